@@ -1394,7 +1394,7 @@ Public Class pRoMiSeUtil
                     ElseIf dclDecimal >= 0.25 Then
                         dclResult = Decimal.Truncate(dclPrice) + 0.25
                     Else
-                        dclResult = Decimal.Truncate(dclPrice) + 0.25
+                        dclResult = Decimal.Truncate(dclPrice)
                     End If
                 End If
 
