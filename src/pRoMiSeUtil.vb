@@ -306,7 +306,8 @@ Public Class pRoMiSeUtil
             End If
         ElseIf currentTime.Hour = startTime.Hour And currentTime.Minute >= startTime.Minute Then
             'นอกพิกัด
-            Return True
+            ' A window that ends later in the same hour is left after its end minute.
+            Return Not (endTime.Hour = startTime.Hour And endTime.Minute >= startTime.Minute And currentTime.Minute > endTime.Minute)
         ElseIf startTime.Hour > endTime.Hour And startTime.Hour > currentTime.Hour Then
             'เลยพิกัดแต่ยังไม่เข้าพิกัด
             If endTime.Hour > currentTime.Hour Then
@@ -838,10 +839,11 @@ Public Class pRoMiSeUtil
                     Case 0
                         strTemp = strTemp & ConvertNumberToAlphabet(CStr(intNumber)) & "แสน"
                     Case 1
-                        ' A final ones digit of 1 is written เอ็ด only when the number has more
-                        ' than one digit. 11 gives สิบเอ็ด, while 1 alone gives หนึ่ง.
-                        If intPos = 1 And Len(strInteger) > 1 Then
-                            If CInt(Mid(strInteger, Len(strInteger))) <= 1 Then    'number 1
+                        ' A ones or millions digit of 1 is written เอ็ด only when a higher digit
+                        ' stands before it. 11 gives สิบเอ็ด and 11,000,000 gives สิบเอ็ดล้าน,
+                        ' while 1 alone gives หนึ่ง.
+                        If Len(strInteger) > intPos Then
+                            If intNumber = 1 Then    'number 1
                                 strTemp = strTemp & "เอ็ด" 'กรณีเลขหลักเดียว ถ้าเป็นเลข 1 ให้ออกเป็นเอ็ด
                             Else
                                 strTemp = strTemp & ConvertNumberToAlphabet(CStr(intNumber))
@@ -1219,13 +1221,13 @@ Public Class pRoMiSeUtil
     ''' <remarks></remarks>
     Public Shared Function ConvertHeightMilimeterToPixelForNewImage(ByVal currentImg As System.Drawing.Image, ByVal milimeterValue As Single) As Single
 
-        Return CSng((milimeterValue * currentImg.VerticalResolution / 25))
+        Return CSng((milimeterValue * currentImg.VerticalResolution / 25.4))
 
     End Function
 
     Public Shared Function ConvertWidthMilimeterToPixelForNewImage(ByVal currentImg As System.Drawing.Image, ByVal milimeterValue As Single) As Single
 
-        Return CSng((milimeterValue * currentImg.HorizontalResolution / 25))
+        Return CSng((milimeterValue * currentImg.HorizontalResolution / 25.4))
 
     End Function
 
@@ -1236,11 +1238,11 @@ Public Class pRoMiSeUtil
     ''' <returns> ขนาดที่ต้องการ</returns>
     ''' <remarks></remarks>
     Public Shared Function ConvertImageHeightFromPixelToMillimeter(ByVal img As System.Drawing.Image) As Single
-        Return CSng((img.Height * 25) / img.VerticalResolution)
+        Return CSng((img.Height * 25.4) / img.VerticalResolution)
     End Function
 
     Public Shared Function ConvertImageWidthFromPixelToMillimeter(ByVal img As System.Drawing.Image) As Single
-        Return CSng((img.Width * 25) / img.HorizontalResolution)
+        Return CSng((img.Width * 25.4) / img.HorizontalResolution)
     End Function
 
     ''' <summary>

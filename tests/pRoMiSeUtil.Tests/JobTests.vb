@@ -64,6 +64,8 @@ Public Class JobTests
         Assert.Equal(Today, pRoMiSeUtil.GetCurrentOperateDay(Today, Today))
         Assert.True(pRoMiSeUtil.IsTimeBetween(New DateTime(2024, 3, 5, 12, 0, 0), open, close))
         Assert.False(pRoMiSeUtil.IsTimeBetween(New DateTime(2024, 3, 5, 22, 1, 0), open, close))
+        ' A window inside one hour closes after its end minute.
+        Assert.False(pRoMiSeUtil.IsTimeBetween(New DateTime(2024, 3, 5, 17, 45, 0), New DateTime(2000, 1, 1, 17, 0, 0), New DateTime(2000, 1, 1, 17, 30, 0)))
         Assert.Equal(0, pRoMiSeUtil.CompareOnlyTime(New DateTime(2024, 3, 5, 10, 15, 59), New DateTime(1999, 1, 1, 10, 15, 0)))
         Assert.True(pRoMiSeUtil.CompareOnlyTime(open, close) < 0)
     End Sub
@@ -248,11 +250,11 @@ Public Class JobTests
     <Fact>
     Public Sub Job21_ImageSizeInMillimetresAndPixels()
         Dim img As New Bitmap(200, 50)
-        img.SetResolution(100, 100)
-        Assert.Equal(50.0F, pRoMiSeUtil.ConvertImageWidthFromPixelToMillimeter(img))
-        Assert.Equal(12.5F, pRoMiSeUtil.ConvertImageHeightFromPixelToMillimeter(img))
-        Assert.Equal(200.0F, pRoMiSeUtil.ConvertWidthMilimeterToPixelForNewImage(img, 50))
-        Assert.Equal(50.0F, pRoMiSeUtil.ConvertHeightMilimeterToPixelForNewImage(img, 12.5F))
+        img.SetResolution(254, 254)
+        Assert.Equal(20.0F, pRoMiSeUtil.ConvertImageWidthFromPixelToMillimeter(img))
+        Assert.Equal(5.0F, pRoMiSeUtil.ConvertImageHeightFromPixelToMillimeter(img))
+        Assert.Equal(200.0F, pRoMiSeUtil.ConvertWidthMilimeterToPixelForNewImage(img, 20))
+        Assert.Equal(50.0F, pRoMiSeUtil.ConvertHeightMilimeterToPixelForNewImage(img, 5))
     End Sub
 
     Friend Shared Function SaleModes() As DataTable
