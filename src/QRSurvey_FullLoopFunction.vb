@@ -89,13 +89,13 @@ Public Class QRSurvey_FullLoopFunction
             Return ""
         End If
 
-        Dim sb As String = ""
+        Dim strResult As String = ""
         Dim remainder As Integer
 
         ' For example, 71 gives remainder 35 ("Z"), then 1, so the result is "1Z".
         While (value >= base)
             remainder = Convert.ToInt32(value Mod base)
-            sb = chars.Substring(remainder, 1) + sb
+            strResult = chars.Substring(remainder, 1) + strResult
             ' Taking off the remainder first keeps the division exact, so value stays a whole
             ' number.
             value -= CDec(remainder)
@@ -103,17 +103,17 @@ Public Class QRSurvey_FullLoopFunction
         End While
 
         If (value > 0) Then
-            sb = chars.Substring(Convert.ToInt32(value), 1) + sb
+            strResult = chars.Substring(Convert.ToInt32(value), 1) + strResult
         End If
 
         ' A zero value gives "0".
-        If (String.IsNullOrEmpty(sb)) Then
-            sb = "0"
+        If (String.IsNullOrEmpty(strResult)) Then
+            strResult = "0"
         End If
 
         remainder = Nothing
         chars = Nothing
 
-        Return sb
+        Return strResult
     End Function
 End Class

@@ -798,7 +798,7 @@ Public Class pRoMiSeUtil
     ''' <returns>  สตริงเงิน ไทย </returns>
     ''' <remarks></remarks>
     Public Shared Function ConvertMoneyToAlphabet(ByVal dclMoney As Decimal) As String
-        Dim intPos, intLeng, intNumber, index1 As Integer
+        Dim intPos, intLeng, intNumber, intUnitIndex As Integer
         Dim strUnitName, strTemp, strMoneyText, strInteger, strSatang As String
         strTemp = ""
 
@@ -833,9 +833,9 @@ Public Class pRoMiSeUtil
         ' million word.
         For intPos = intLeng To 1 Step -1
             intNumber = CInt(Mid(strInteger, Len(strInteger) - intPos + 1, 1))
-            index1 = intPos Mod 6
+            intUnitIndex = intPos Mod 6
             If intNumber > 0 Then
-                Select Case index1
+                Select Case intUnitIndex
                     Case 0
                         strTemp = strTemp & ConvertNumberToAlphabet(CStr(intNumber)) & "แสน"
                     Case 1
@@ -948,7 +948,7 @@ Public Class pRoMiSeUtil
     End Function
 
     Public Shared Function ConvertMoneyToAlphabetInEnglish(ByVal dclMoney As Decimal, ByVal largeCurrencyUnit As String, ByVal smallCurrencyUnit As String) As String
-        Dim intPos, intIntegerNo, intDeimalPos As Integer
+        Dim intSatang, intIntegerNo, intDeimalPos As Integer
         Dim strTemp, strMoney, strSatang As String
         ' Decimal.ToString keeps the value's scale, so 12.50 gives "12.50" and 12 gives "12". Only
         ' the first two digits after the point are read as the small unit.
@@ -966,10 +966,10 @@ Public Class pRoMiSeUtil
         If Len(strSatang) = 1 Then
             strSatang = strSatang & "0"
         End If
-        intPos = CInt(strSatang)
+        intSatang = CInt(strSatang)
         strMoney = ConvertNumberIntoAlphabetInEnglish(intIntegerNo) & " " & largeCurrencyUnit
-        If intPos > 0 Then
-            strMoney = strMoney & " " & ConvertNumberIntoAlphabetInEnglish(intPos) & " " & smallCurrencyUnit
+        If intSatang > 0 Then
+            strMoney = strMoney & " " & ConvertNumberIntoAlphabetInEnglish(intSatang) & " " & smallCurrencyUnit
         End If
 
         Return strMoney
@@ -977,7 +977,7 @@ Public Class pRoMiSeUtil
     End Function
 
     Private Shared Function ConvertNumberIntoAlphabetInEnglish(ByVal number As Integer) As String
-        Dim index, intTwoDigit, intHundred, intTen, intOne, intLeng As Integer
+        Dim index, intTwoDigit, intHundred, intTen, intOne, intThreeDigit As Integer
         Dim strList() As String = New String() _
            {"", "one", "two", "three", "four", "five", "six", "seven", _
                 "eight", "nine", "ten", "eleven", "twelve", "thirteen", _
@@ -1020,11 +1020,11 @@ Public Class pRoMiSeUtil
                 strTemp = Mid(strNumber, Len(strNumber) - 2)
             End If
 
-            intLeng = CInt(strTemp)
-            intTwoDigit = intLeng Mod 100
-            intHundred = intLeng \ 100
+            intThreeDigit = CInt(strTemp)
+            intTwoDigit = intThreeDigit Mod 100
+            intHundred = intThreeDigit \ 100
             intTen = intTwoDigit \ 10
-            intOne = intLeng Mod 10
+            intOne = intThreeDigit Mod 10
             ' A group of three zeros gets no group name, so 1,000,005 reads "one million five".
             If index > 0 And intHundred + intTen + intOne > 0 Then
                 strResult = Trim(strGroup(index) & " " & strResult)
@@ -1116,14 +1116,14 @@ Public Class pRoMiSeUtil
         ' colon, green and blue are 0 and the text after it is ignored. Each part must be 0–255 or
         ' Color.FromArgb throws.
         Dim colorString As String = keyValue
-        Dim commaIndexString As Integer = InStr(colorString, ":")
-        If commaIndexString > 0 Then
-            red = CInt(Mid(colorString, 1, commaIndexString - 1))
-            colorString = Mid(colorString, commaIndexString + 1)
-            commaIndexString = InStr(colorString, ":")
-            If commaIndexString > 0 Then
-                green = CInt(Mid(colorString, 1, commaIndexString - 1))
-                blue = CInt(Mid(colorString, commaIndexString + 1))
+        Dim colonIndex As Integer = InStr(colorString, ":")
+        If colonIndex > 0 Then
+            red = CInt(Mid(colorString, 1, colonIndex - 1))
+            colorString = Mid(colorString, colonIndex + 1)
+            colonIndex = InStr(colorString, ":")
+            If colonIndex > 0 Then
+                green = CInt(Mid(colorString, 1, colonIndex - 1))
+                blue = CInt(Mid(colorString, colonIndex + 1))
             Else
                 green = 0
                 blue = 0
@@ -1723,23 +1723,23 @@ Public Class pRoMiSeUtil
     ''' <returns> ข้อความที่ต่อ CheckSum แล้ว </returns>
     ''' <remarks></remarks>
     Public Shared Function ReturnpRoMiSeEnCryptString(ByVal originalText As String) As String
-        Dim strFound As String
-        strFound = GeneratepRoMiSeCheckSum(originalText)
+        Dim strChecksum As String
+        strChecksum = GeneratepRoMiSeCheckSum(originalText)
         Dim intLen As Integer
-        intLen = Len(strFound)
+        intLen = Len(strChecksum)
         ' The checksum is held to exactly three characters. Longer values keep their first three
         ' digits and shorter ones get trailing zeros, so 15 becomes "150".
         ' IsValidpRoMiSeEnCryptString applies the same rule, and the two must stay in step.
         If intLen <> 3 Then
             If intLen > 3 Then
-                strFound = Mid(strFound, 1, 3)
+                strChecksum = Mid(strChecksum, 1, 3)
             ElseIf intLen < 3 Then
-                Do While Len(strFound) < 3
-                    strFound = strFound & "0"
+                Do While Len(strChecksum) < 3
+                    strChecksum = strChecksum & "0"
                 Loop
             End If
         End If
-        Return originalText & strFound
+        Return originalText & strChecksum
     End Function
     ''' <summary>
     ''' IsValidpRoMiSeEnCryptString : ตรวจสอบ CheckSum และแยกข้อความเดิม
