@@ -71,8 +71,6 @@ Public Class QRSurvey_FullLoopFunction
             newString = ""
         Else
 
-            newSTR = newString
-
             ' Decimal holds up to 28 digits exactly, so the whole joined digit string is
             ' converted as one number.
             newString = ConvertIntValueToBase(Convert.ToDecimal(newString), 36)
@@ -98,8 +96,8 @@ Public Class QRSurvey_FullLoopFunction
             strResult = chars.Substring(remainder, 1) + strResult
             ' Taking off the remainder first keeps the division exact, so value stays a whole
             ' number.
-            value -= CDec(remainder)
-            value = value / CDec(base)
+            value -= remainder
+            value = value / base
         End While
 
         If (value > 0) Then

@@ -1084,12 +1084,10 @@ Public Class pRoMiSeUtil
     End Function
 
     Public Shared Function GetPrintStatus(ByVal printerID As String, ByVal printToKitchen As Integer) As Integer
-        Dim index As Integer
         ' Only the first ID in a comma list counts. An empty or non-numeric first entry is treated
         ' as -1.
         Dim arrSplit() As String = Split(printerID, ",")
-        index = arrSplit.Length
-        If index = 0 Then
+        If arrSplit.Length = 0 Then
             Return GetPrintStatus(-1, printToKitchen)
         End If
 
@@ -1756,17 +1754,15 @@ Public Class pRoMiSeUtil
 
         Dim strChecksumOriginalText As String
         Dim strChecksumEncrypted As String
-        Dim strSinglestringChecksum As String
 
         ' The last three characters are the checksum and everything before them is the payload. A
         ' payload of any length is accepted as long as at least one character remains.
-        strSinglestringChecksum = Mid(encryptText, Len(encryptText) - 2)
+        strChecksumEncrypted = Mid(encryptText, Len(encryptText) - 2)
         originalText = Mid(encryptText, 1, Len(encryptText) - 3)
-        If Not IsNumeric(strSinglestringChecksum) Then
+        If Not IsNumeric(strChecksumEncrypted) Then
             originalText = ""
             Return False
         End If
-        strChecksumEncrypted = strSinglestringChecksum
 
         strChecksumOriginalText = GeneratepRoMiSeCheckSum(originalText)
 
