@@ -1831,7 +1831,7 @@ Public Class pRoMiSeUtil
         ' MaterialParsingToCodeAmountAndPrice return False. When a row exists, every column must
         ' be non-null or CInt throws.
         If dtBarCodeSetting.Rows.Count = 0 Then
-            Return MaterialBarCodeReadingSetting.NewBarCodeReadingSetting(-1, -1, 0, 0, 0, 0, 0, 0, 0)
+            Return MaterialBarCodeReadingSetting.NewBarCodeReadingSetting(-1, -1, 0, 0, 0, 0, 0, 0, False)
         Else
             Return MaterialBarCodeReadingSetting.NewBarCodeReadingSetting(CInt(dtBarCodeSetting.Rows(0)("MaterialCodeStartPosition")), _
                                                         CInt(dtBarCodeSetting.Rows(0)("MaterialCodeNoDigit")), _
@@ -1997,9 +1997,9 @@ Public Class pRoMiSeUtil
     ''' <remarks></remarks>
     Public Shared Function SetStaffTextBarCodeReadingSettingData(ByVal dtStaffTextBarCodeSetting As DataTable) As StaffTextBarCodeReadingSetting
         If dtStaffTextBarCodeSetting.Rows.Count = 0 Then
-            ' With no settings row, the reading type is 0 and the positions are -1, so the
+            ' With no settings row, the reading type is by position and the positions are -1, so the
             ' by-position types return the whole text as the user name.
-            Return StaffTextBarCodeReadingSetting.NewStaffTextReadingSetting(0, -1, -1, 0, 0, "", 0)
+            Return StaffTextBarCodeReadingSetting.NewStaffTextReadingSetting(StaffTextBarCodeReadingSetting.StaffReadingType.NameAndPasswordByPos, -1, -1, 0, 0, "", False)
         Else
             If IsDBNull(dtStaffTextBarCodeSetting.Rows(0)("TextDelimiter")) Then
                 ' A null TextDelimiter is replaced with "" in the caller's table itself.
